@@ -107,10 +107,11 @@ Public Class Form1
         For Each filePath In files
             If CancelRequested Then Exit Sub
 
+            ' CDBuilder splits the paths inside the image at "\", whatever the local separator is.
             Dim isoFilePath As String = Path.Combine(
             isoPath,
             Path.GetFileName(filePath)
-        )
+        ).Replace(Path.DirectorySeparatorChar, "\"c)
 
             builder.AddFile(isoFilePath, filePath)
 
@@ -148,7 +149,7 @@ Public Class Form1
             If CancelRequested Then Exit For
 
             Dim dirName As String = Path.GetFileName(subDir)
-            Dim isoDirPath As String = Path.Combine(isoPath, dirName)
+            Dim isoDirPath As String = Path.Combine(isoPath, dirName).Replace(Path.DirectorySeparatorChar, "\"c)
 
             ' Each directory is added explicitly, so empty subfolders also appear in the image.
             builder.AddDirectory(isoDirPath)
