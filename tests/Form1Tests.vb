@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports DiscUtils.Iso9660
 
 Public Class Form1Tests
 
@@ -64,6 +63,18 @@ Public Class Form1Tests
                     Assert.Equal(DragDropEffects.Copy, e.Effect)
                     Assert.Equal(folder, box.Text)
                 Next
+            End Sub)
+    End Sub
+
+    <Fact>
+    Sub AboutShowsTheVersionAndCloses()
+        Ui.WithForm(DialogResult.OK,
+            Sub(f, answers)
+                f.このソフトについてToolStripMenuItem.PerformClick()
+                Dim about As String = Assert.Single(answers.Seen)
+                Assert.StartsWith("AboutForm", about)
+                Assert.Contains(GetType(Form1).Assembly.GetName().Version.ToString(), about)
+                Assert.Empty(Application.OpenForms.OfType(Of AboutForm)())
             End Sub)
     End Sub
 

@@ -16,6 +16,14 @@ Public Class IsoTests
         Ui.PumpUntil(Function() f.IsDisposed OrElse f.Button1.Enabled)
     End Sub
 
+    ''' <summary>Fills Source with 20 files, and has act run as soon as the walk has added one.</summary>
+    Private Sub DuringTheWalk(f As Form1, act As Action)
+        For i As Integer = 1 To 20
+            File.WriteAllText(Path.Combine(Source, i & ".txt"), "x")
+        Next
+        AddHandler f.Label1.TextChanged, Sub() If f.Label1.Text.StartsWith("1 / 20") Then act()
+    End Sub
+
     Private Shared Function ReadText(reader As CDReader, name As String) As String
         Using s As Stream = reader.OpenFile(name, FileMode.Open), r As New StreamReader(s)
             Return r.ReadToEnd()
@@ -87,14 +95,9 @@ Public Class IsoTests
 
     <Fact>
     Sub CancelDuringTheWalkLeavesNoFile()
-        For i As Integer = 1 To 20
-            File.WriteAllText(Path.Combine(Source, i & ".txt"), "x")
-        Next
-
         Ui.WithForm(DialogResult.OK,
             Sub(f, answers)
-                AddHandler f.Label1.TextChanged,
-                    Sub() If f.Label1.Text.StartsWith("1 / 20") Then f.Button2.PerformClick()
+                DuringTheWalk(f, Sub() f.Button2.PerformClick())
                 Fill(f, "out")
                 Make(f)
                 Assert.Equal("キャンセルしました。", f.Label1.Text)
@@ -106,14 +109,9 @@ Public Class IsoTests
 
     <Fact>
     Sub ClosingWhileItRunsAsksAndOnlyNoLetsItFinish()
-        For i As Integer = 1 To 20
-            File.WriteAllText(Path.Combine(Source, i & ".txt"), "x")
-        Next
-
         Ui.WithForm(DialogResult.No,
             Sub(f, answers)
-                AddHandler f.Label1.TextChanged,
-                    Sub() If f.Label1.Text.StartsWith("1 / 20") Then f.Close()
+                DuringTheWalk(f, Sub() f.Close())
                 Fill(f, "out")
                 Make(f)
                 Assert.StartsWith("CancelConfirmForm", answers.Seen(0))
@@ -129,18 +127,6 @@ Public Class IsoTests
             End Sub)
 
         Assert.Equal({Path.Combine(Destination, "out.iso")}, Directory.GetFiles(Destination))
-    End Sub
-
-    <Fact>
-    Sub AboutShowsTheVersionAndCloses()
-        Ui.WithForm(DialogResult.OK,
-            Sub(f, answers)
-                f.このソフトについてToolStripMenuItem.PerformClick()
-                Dim about As String = Assert.Single(answers.Seen)
-                Assert.StartsWith("AboutForm", about)
-                Assert.Contains(GetType(Form1).Assembly.GetName().Version.ToString(), about)
-                Assert.Empty(Application.OpenForms.OfType(Of AboutForm)())
-            End Sub)
     End Sub
 
 End Class
