@@ -221,6 +221,8 @@ Public Class Form1
                     Label1.Text = "キャンセル処理中..."
 
                 End If
+
+                f.Dispose()
             End If
         End If
 
@@ -404,7 +406,10 @@ Public Class Form1
 
             Dim success As Boolean = Await CreateIsoFromFolder(folderPath, outputIsoPath)
 
-            ' Every False result ends here and is reported to the user as a cancellation.
+            ' False without a cancel means the leftover temp file could not be deleted, and
+            ' CreateIsoFromFolder has shown that error already. Any other False is a cancellation.
+            If success = False AndAlso CancelRequested = False Then Exit Sub
+
             If success = False OrElse CancelRequested Then
                 ' キャンセルされた場合、途中のtmpファイルを削除
                 Dim tmpFile As String = outputIsoPath & ".tmp"

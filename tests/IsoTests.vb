@@ -24,6 +24,14 @@ Public Class IsoTests
         AddHandler f.Label1.TextChanged, Sub() If f.Label1.Text.StartsWith("1 / 20") Then act()
     End Sub
 
+    ''' <summary>Runs chattr, which alone makes a file that root cannot delete.</summary>
+    Private Shared Sub Chattr(flag As String, file As String)
+        Using p As Process = Process.Start("chattr", flag & " " & file)
+            p.WaitForExit()
+            Assert.Equal(0, p.ExitCode)
+        End Using
+    End Sub
+
     Private Shared Function ReadText(reader As CDReader, name As String) As String
         Using s As Stream = reader.OpenFile(name, FileMode.Open), r As New StreamReader(s)
             Return r.ReadToEnd()
@@ -87,6 +95,15 @@ Public Class IsoTests
                 check(Path.Combine(Source, "none"), Destination, "x", "ISOにするフォルダーを指定")
                 check(Source, Destination, "old", "上書きしますか")
                 check(empty, Destination, "x", "ファイルがありません")
+                ' A leftover .tmp that cannot be deleted is an error, not a cancel.
+                Dim locked As String = Path.Combine(Ui.NewFolder(), "x.iso.tmp")
+                File.WriteAllText(locked, "")
+                Chattr("+i", locked)
+                Try
+                    check(Source, Path.GetDirectoryName(locked), "x", "削除できません")
+                Finally
+                    Chattr("-i", locked)
+                End Try
                 Assert.True(f.Button1.Enabled)
             End Sub)
 
@@ -116,6 +133,7 @@ Public Class IsoTests
                 Make(f)
                 Assert.StartsWith("CancelConfirmForm", answers.Seen(0))
                 Assert.Equal("ISO作成完了", f.Label1.Text)
+                Assert.True(answers.Dialogs(0).IsDisposed)
                 Assert.True(File.Exists(Path.Combine(Destination, "out.iso")))
 
                 answers.Answer = DialogResult.Yes

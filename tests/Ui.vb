@@ -82,13 +82,15 @@ End Module
 
 ''' <summary>
 ''' Answers each modal dialog with Answer from a timer (MONO.md), and keeps what each showed: a
-''' MessageBox's text, or another form's type name and the texts of its controls.
+''' MessageBox's text, or another form's type name and the texts of its controls, and that form
+''' in Dialogs.
 ''' </summary>
 Friend Class Answerer
     Implements IDisposable
 
     Public Answer As DialogResult
     Public ReadOnly Seen As New List(Of String)
+    Public ReadOnly Dialogs As New List(Of Form)
     Private WithEvents Ticker As New System.Windows.Forms.Timer With {.Interval = 50}
 
     Sub New(answer As DialogResult)
@@ -112,6 +114,7 @@ Friend Class Answerer
                         f.DialogResult = DialogResult.Abort
                     Else
                         Seen.Add(f.GetType().Name & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                        Dialogs.Add(f)
                         button.PerformClick()
                     End If
                 End If
